@@ -3,6 +3,7 @@ Public Class ProxyCredsTests
     Implements IDisposable
 
     Private ReadOnly m_szDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    Private ReadOnly m_szFile As String = Path.Combine(m_szDir, "ProxyConfig.txt")
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(m_szDir, True)
@@ -12,7 +13,7 @@ Public Class ProxyCredsTests
     Private Function Records(ByVal frm As frmProxyCreds) As String()
         Dim szKey As Object = GetType(frmProxyCreds).GetField("m_szKey", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
         Dim miDecrypt As MethodInfo = GetType(frmProxyCreds).GetMethod("Decrypt", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Return File.ReadAllLines(Path.Combine(m_szDir, "ProxyConfig.txt")).Select(
+        Return File.ReadAllLines(m_szFile).Select(
             Function(szLine) szLine.Split(ChrW(3))(0) & "|" & CStr(miDecrypt.Invoke(frm, {szLine.Split(ChrW(3))(1), szKey}))).ToArray()
     End Function
 
@@ -29,7 +30,7 @@ Public Class ProxyCredsTests
             frm.btnOK.PerformClick()
 
             Assert.Equal(DialogResult.OK, frm.DialogResult)
-            Assert.NotEqual("SERVER" & ChrW(3) & "proxy.example", File.ReadAllLines(Path.Combine(m_szDir, "ProxyConfig.txt"))(0))
+            Assert.NotEqual("SERVER" & ChrW(3) & "proxy.example", File.ReadAllLines(m_szFile)(0))
             Assert.Equal({"SERVER|proxy.example", "DOMAIN|CORP", "BASICAUTH|True", "DEFAULTCREDS|False", "PORT|8080", "USER|alice", "PASS|s3cret"}, Records(frm))
         End Using
     End Sub
@@ -42,7 +43,7 @@ Public Class ProxyCredsTests
             frm.chkUseDefaultCreds.Checked = True
             frm.btnOK.PerformClick()
 
-            Assert.Equal("SERVER" & ChrW(3), File.ReadAllLines(Path.Combine(m_szDir, "ProxyConfig.txt"))(0))
+            Assert.Equal("SERVER" & ChrW(3), File.ReadAllLines(m_szFile)(0))
             Assert.Equal({"SERVER|", "DOMAIN|", "BASICAUTH|False", "DEFAULTCREDS|True", "PORT|0", "USER|", "PASS|"}, Records(frm))
         End Using
     End Sub
@@ -56,7 +57,7 @@ Public Class ProxyCredsTests
 
             Assert.Equal(DialogResult.Cancel, frm.DialogResult)
             Assert.False(frm.Visible)
-            Assert.False(File.Exists(Path.Combine(m_szDir, "ProxyConfig.txt")))
+            Assert.False(File.Exists(m_szFile))
         End Using
     End Sub
 
