@@ -96,6 +96,7 @@ namespace ProgUpdate
                                         break;
                                 }
                             }
+                            mgmtObj.Dispose();
                         }
                     }
 
@@ -113,6 +114,7 @@ namespace ProgUpdate
                         //exists -and has service pack 1
                         bIsSQLInstalled = true;
                     }
+                    queryCollection.Dispose();
                 }
 
                 if (mos != null)

@@ -81,28 +81,33 @@ namespace ProgUpdate
                 // to work.
                 string fileName = GetFileName(ref szFontFile);
                 PrivateFontCollection pfc = new PrivateFontCollection();
-                pfc.AddFontFile(szFontFile);
-                // The family name comes from the file itself and becomes the registry value name.
-                // An existing entry with the same name is overwritten.
-                string fontName = pfc.Families[0].Name;
-
                 bool success = false;
-                if (fontName != null)
+                try
                 {
-                    try
+                    pfc.AddFontFile(szFontFile);
+                    // The family name comes from the file itself and becomes the registry value
+                    // name. An existing entry with the same name is overwritten.
+                    string fontName = pfc.Families[0].Name;
+
+                    if (fontName != null)
                     {
-                        NativeMethods.AddFontResource(fileName);
-                        reg.SetValue(fontName, fileName);
-                        success = true;
-                    }
-                    catch (Exception ex)
-                    {
-                        success = false;
+                        try
+                        {
+                            NativeMethods.AddFontResource(fileName);
+                            reg.SetValue(fontName, fileName);
+                            success = true;
+                        }
+                        catch (Exception ex)
+                        {
+                            success = false;
+                        }
                     }
                 }
-
-                reg.Close();
-                pfc.Dispose();
+                finally
+                {
+                    reg.Close();
+                    pfc.Dispose();
+                }
 
                 if (success)
                 {
@@ -129,7 +134,7 @@ namespace ProgUpdate
 
         #endregion
         /// <summary>
-        /// Maps an application to its window title and a lowercase process-name fragment. Any value
+        /// Maps an application to its window title and its lowercase process name. Any value
         /// not listed, including EposConfig, yields two empty strings.
         /// </summary>
         private static void GetWindowClassName(eApplication eApp, ref string szWindow, ref string szClassName)
@@ -216,9 +221,9 @@ namespace ProgUpdate
                         szProc = string.Empty; 
                     }
 
-                    // Matching is a case-insensitive substring test, so one short name can hit
-                    // several processes, and every matching process gets the message.
-                    if (szProc != null && szProc.Length > 0 && szProc.ToLower().Contains(szProcessName.ToLower()))
+                    // Matching is a case-insensitive test of the whole name, so every running
+                    // instance of the application gets the message.
+                    if (szProc != null && szProc.Length > 0 && szProc.ToLower() == szProcessName.ToLower())
                     {
                         // Send a message over
                         SMResult.iResult = NativeMethods.SendCopyDataMsg(szWindow, szMessage);
@@ -270,7 +275,7 @@ namespace ProgUpdate
             return SMResult;
         }
         /// <summary>
-        /// Kills every process whose name contains the fragment. m_iFoundAppCount counts matches,
+        /// Kills every process with the application's name. m_iFoundAppCount counts matches,
         /// not successful kills, and m_szErr keeps only the last failure's message.
         /// </summary>
         public static KillAppResult KILLApplication(eApplication Application)
@@ -282,8 +287,7 @@ namespace ProgUpdate
            
             killResult.m_iFoundAppCount = 0;
            
-            // An empty fragment would match every process, so applications without one are never
-            // killed.
+            // Applications without a process name are never killed.
             if (szProccessName.Length > 0)
             {
                 foreach (Process TmpProg in Process.GetProcesses())
@@ -299,7 +303,7 @@ namespace ProgUpdate
                         szProc = string.Empty;
                     }
 
-                    if (szProc != null && szProc.Length > 0 && szProc.ToLower().Contains(szProccessName.ToLower()))
+                    if (szProc != null && szProc.Length > 0 && szProc.ToLower() == szProccessName.ToLower())
                     {
                         killResult.m_iFoundAppCount += 1;
                         // close the sucker out
@@ -320,7 +324,7 @@ namespace ProgUpdate
         }
         /// <summary>
         /// Returns true if a window with the exact title exists. Otherwise it returns true only if
-        /// at least iInstanceCount processes match the name fragment.
+        /// at least iInstanceCount processes have the application's name.
         /// </summary>
         public static bool WindowOpen(eApplication Application, int iInstanceCount)
         {
@@ -357,9 +361,8 @@ namespace ProgUpdate
                         szProc = string.Empty;
                     }
 
-                    // Unlike the other scans, an empty fragment is not guarded here. Contains("")
-                    // is true for every named process, so EposConfig counts them all.
-                    if (szProc != null && szProc.Length > 0 && szProc.ToLower().Contains(szProccessName.ToLower()))
+                    // EposConfig's empty name matches no process, as unnamed entries are skipped.
+                    if (szProc != null && szProc.Length > 0 && szProc.ToLower() == szProccessName.ToLower())
                     {
                         iFoundAppCount += 1;                        
                     }

@@ -2,7 +2,7 @@ Namespace ProgUpdate
 Public Class cSendMessage
 
     ''' <summary>
-    ''' Values start at 1. Each member maps to a window title and a process-name fragment in
+    ''' Values start at 1. Each member maps to a window title and a process name in
     ''' GetWindowClassName, except EposConfig.
     ''' </summary>
     Public Enum eApplication
@@ -71,24 +71,26 @@ Public Class cSendMessage
         If Not oFont Is Nothing Then
             ' The registry value holds only the bare file name, not the full path.
             szFileName = GetFileName(szFontFile)
-            ' AddFontFile is outside any Try, so a file that is not a readable font throws to the
-            ' caller.
-            oFonts.AddFontFile(szFontFile)
-            ' The first family in the file names the registry value, e.g. a file holding "Arial"
-            ' writes Arial = arial.ttf.
-            szFamilyName = oFonts.Families(0).Name
-            If Not szFamilyName Is Nothing Then
-                Try
-                    NativeMethods.AddFontResource(szFileName)
-                    oFont.SetValue(szFamilyName, szFileName)
-                    bOK = True
-                Catch ex As Exception
-                    bOK = False
-                End Try
-            End If
-            ' Closed whether or not registration succeeded.
-            oFont.Close()
-            oFonts.Dispose()
+            Try
+                ' A file that is not a readable font throws to the caller, after the Finally.
+                oFonts.AddFontFile(szFontFile)
+                ' The first family in the file names the registry value, e.g. a file holding "Arial"
+                ' writes Arial = arial.ttf.
+                szFamilyName = oFonts.Families(0).Name
+                If Not szFamilyName Is Nothing Then
+                    Try
+                        NativeMethods.AddFontResource(szFileName)
+                        oFont.SetValue(szFamilyName, szFileName)
+                        bOK = True
+                    Catch ex As Exception
+                        bOK = False
+                    End Try
+                End If
+            Finally
+                ' Closed whether or not registration succeeded.
+                oFont.Close()
+                oFonts.Dispose()
+            End Try
             If bOK = True Then
                 ' Broadcasts WM_FONTCHANGE (HWND_BROADCAST, 0x1D) only after the registry write
                 ' succeeded, so running programs reload their font lists.
@@ -343,8 +345,8 @@ Public Class cSendMessage
     End Sub
 
     ''' <summary>
-    ''' EposConfig and any unlisted value leave both strings empty. Fragments overlap: "poslink"
-    ''' also matches "poslinkkv", and "eftconnect" also matches "eftconnectv3".
+    ''' EposConfig and any unlisted value leave both strings empty. Names are matched whole, so
+    ''' "poslink" does not match "poslinkkv", nor "eftconnect" "eftconnectv3".
     ''' </summary>
     Private Sub GetWindowClassName(ByVal eApp As eApplication, ByRef szWindow As String, ByRef szClassName As String)
         szWindow = ""
@@ -416,7 +418,7 @@ Public Class cSendMessage
 
                 If szName IsNot Nothing Then
                     If szName.Length > 0 Then
-                        If szName.ToLower.Contains(szClassName.ToLower) = True Then
+                        If szName.ToLower = szClassName.ToLower Then
                             eResult.iResult = NativeMethods.SendCopyDataMsg(szWindow, szMessage)
                             ' A result below 1 counts as failure. For QUIT_APP the target may
                             ' already have closed, so the process is killed and that counts as
@@ -443,7 +445,7 @@ Public Class cSendMessage
         End If
 
         ' Runs when no scan send succeeded, even if no process matched. It reaches windows whose
-        ' process name lacks the fragment, and overwrites iResult.
+        ' process name differs, and overwrites iResult.
         If eResult.bCommOK = False Then
             eResult.iResult = NativeMethods.SendCopyDataMsg(szWindow, szMessage)
         End If
@@ -480,7 +482,7 @@ Public Class cSendMessage
 
                 If szName IsNot Nothing Then
                     If szName.Length > 0 Then
-                        If szName.ToLower.Contains(szClassName.ToLower) = True Then
+                        If szName.ToLower = szClassName.ToLower Then
                             KillAppResult.m_iFoundAppCount += 1
                             Try
                                 theProc.Kill()
@@ -536,7 +538,7 @@ Public Class cSendMessage
 
                 If szName IsNot Nothing Then
                     If szName.Length > 0 Then
-                        If szName.ToLower.Contains(szClassName.ToLower) = True Then
+                        If szName.ToLower = szClassName.ToLower Then
                             iWinCount += 1
                         End If
                     End If

@@ -89,24 +89,27 @@ Public Class frmProxyCreds
 
         If (swFile IsNot Nothing) Then
 
-            'Create encrypted record
-            swFile.WriteLine("SERVER" & ChrW(3) & Encrypt(ProxyServer, m_szKey))
-            swFile.WriteLine("DOMAIN" & ChrW(3) & Encrypt(ProxyDomain, m_szKey))
-            swFile.WriteLine("BASICAUTH" & ChrW(3) & Encrypt(CStr(ProxyBasicAuth), m_szKey))
-            swFile.WriteLine("DEFAULTCREDS" & ChrW(3) & Encrypt(CStr(ProxyDefaultCredentials), m_szKey))
-            swFile.WriteLine("PORT" & ChrW(3) & Encrypt(CStr(ProxyPort), m_szKey))
-            swFile.WriteLine("USER" & ChrW(3) & Encrypt(UserName, m_szKey))
-            swFile.WriteLine("PASS" & ChrW(3) & Encrypt(Password, m_szKey))
-
             Try
-                swFile.Close()
-            Catch ex As Exception
+                'Create encrypted record
+                swFile.WriteLine("SERVER" & ChrW(3) & Encrypt(ProxyServer, m_szKey))
+                swFile.WriteLine("DOMAIN" & ChrW(3) & Encrypt(ProxyDomain, m_szKey))
+                swFile.WriteLine("BASICAUTH" & ChrW(3) & Encrypt(CStr(ProxyBasicAuth), m_szKey))
+                swFile.WriteLine("DEFAULTCREDS" & ChrW(3) & Encrypt(CStr(ProxyDefaultCredentials), m_szKey))
+                swFile.WriteLine("PORT" & ChrW(3) & Encrypt(CStr(ProxyPort), m_szKey))
+                swFile.WriteLine("USER" & ChrW(3) & Encrypt(UserName, m_szKey))
+                swFile.WriteLine("PASS" & ChrW(3) & Encrypt(Password, m_szKey))
+            Finally
+                Try
+                    swFile.Close()
+                Catch ex As Exception
+                End Try
+
+                Try
+                    swFile.Dispose()
+                Catch ex As Exception
+                End Try
             End Try
 
-            Try
-                swFile.Dispose()
-            Catch ex As Exception
-            End Try
             swFile = Nothing
         End If
 
